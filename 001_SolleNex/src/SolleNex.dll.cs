@@ -109,7 +109,7 @@ internal sealed partial class __clsLINScriptInterpreter_EventProvider : __clsLIN
 
     public void Dispose()
     {
-        Finalize();
+        ReleaseSinks();
         System.GC.SuppressFinalize(this);
     }
 }

@@ -118,9 +118,25 @@ namespace SolleNex
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		byte ComputeIDParity([In] byte ID);
 
+		/// <summary>
+		/// The bytes of the last frame read by ReadFrame.
+		/// </summary>
+		[DispId(1610809368)]
+		Array Data
+		{
+			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+			get;
+		}
+
 		[DispId(1610809372)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		void Terminate();
+	}
+	[ComImport]
+	[Guid("F27A2CC8-9051-4083-A4D2-984ED20ECB60")]
+	[CoClass(typeof(clsLINClass))]
+	public interface clsLIN : _clsLIN
+	{
 	}
 	[Guid("A152DB5E-9626-414B-8A8E-0673027B1C94")]
 	[ComImport]
@@ -143,6 +159,19 @@ namespace SolleNex
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		void Terminate();
 	}
+	[ComImport]
+	[Guid("A152DB5E-9626-414B-8A8E-0673027B1C94")]
+	[CoClass(typeof(clsLINScriptInterpreterClass))]
+	public interface clsLINScriptInterpreter : _clsLINScriptInterpreter, __clsLINScriptInterpreter_Event
+	{
+	}
+	[ComEventInterface(typeof(__clsLINScriptInterpreter), typeof(__clsLINScriptInterpreter_EventProvider))]
+	[TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
+	public interface __clsLINScriptInterpreter_Event
+	{
+		event __clsLINScriptInterpreter_ExecutionProgressEventHandler ExecutionProgress;
+	}
 	[Guid("A360CE9C-8308-4258-A89E-58EDB1645403")]
 	[ComImport]
 	[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -151,6 +180,12 @@ namespace SolleNex
 		[DispId(1610809344)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		void LogEntry([MarshalAs(UnmanagedType.BStr)][In] string LINScript);
+	}
+	[ComImport]
+	[Guid("A360CE9C-8308-4258-A89E-58EDB1645403")]
+	[CoClass(typeof(icLogClass))]
+	public interface icLog : _icLog
+	{
 	}
 	[Guid("02FD9013-A9AE-43C2-A322-7F7781256F83")]
 	[ClassInterface(ClassInterfaceType.None)]
@@ -202,6 +237,13 @@ namespace SolleNex
 		[DispId(1610809367)]
 		public virtual extern byte ComputeIDParity([In] byte ID);
 
+		[DispId(1610809368)]
+		public virtual extern Array Data
+		{
+			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+			get;
+		}
+
 		[DispId(1610809372)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public virtual extern void Terminate();
@@ -229,6 +271,8 @@ namespace SolleNex
 		[DispId(1610809363)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public virtual extern void Terminate();
+
+		public virtual extern event __clsLINScriptInterpreter_ExecutionProgressEventHandler ExecutionProgress;
 	}
 	[Guid("FE050D13-F7C6-4F1F-A56C-EDDDB0CF8CF2")]
 	public enum eBit

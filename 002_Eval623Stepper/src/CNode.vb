@@ -1,4 +1,4 @@
-Public Class CNode
+Partial Public Class CNode
     Private MasterTimer As CTimer
     Private _Connected As Boolean = False 'Flag used to check if CNode matches a node in the Serial Bus
     Private _NodeAddress As Byte = 0 '(MSB used for parity bit and LSB used to store address: 0-15): Holds information about the Node annexed to the CNode. DO NOT MODIFY OUTSIDE THE CONSTRUCTOR
@@ -137,6 +137,8 @@ Public Class CNode
 
     ''' <summary>
     ''' Node Architecture constructor.  
+    ''' The timer is shared, not owned: every node built with it sends its frames through the same
+    ''' object.
     ''' </summary>
     ''' <param name="NodeAddress">Holds the pure (LSB & parity bit) value of a node address</param>
     ''' <remarks>CNode should be initialized only with the pure value of a node address. CNode will not verify the validity of the address.</remarks>
@@ -249,7 +251,7 @@ Public Class CNode
     End Property
 
     ''' <summary>Word type value</summary>
-    ''' <remarks></remarks>
+    ''' <remarks>CInt rounds fractional values to the nearest even number (2.5 becomes 2).</remarks>
     Public Property LED1ModData() As Object
         Get
             Return _LED1ModData
@@ -456,7 +458,7 @@ Public Class CNode
     End Property
 
     ''' <summary>XYZ</summary>
-    ''' <remarks></remarks>
+    ''' <remarks>Callers can change entries without the range check in XYZij.</remarks>
     Public ReadOnly Property XYZ() As Double(,)
         Get
             ' This returns the node's own array, not a copy, so any change made through it changes
@@ -1513,7 +1515,7 @@ Public Class CNode
         _Cal33 = 0
         _CalEn = False
         _CmdsOff = False
-        ' Only this method and Connect ever change _Connected.
+        ' Only this method, Connect and Get_Full_Status ever change _Connected.
         _Connected = False
         _ControlEn = True
         _DataErr = False
@@ -1556,7 +1558,11 @@ Public Class CNode
     ''' <param name="Id">Frame's Identifier (Not PID)</param>
     ''' <param name="FData">Data value of the Frame's Checksum</param>
     ''' <returns>Checksum as a byte</returns>
-    ''' <remarks></remarks>
+    ''' <remarks>
+    ''' Classic LIN checksum over the data bytes only. The frames sent with ID 60 and read from
+    ''' &amp;H7D use it, because LIN diagnostic frames always carry the classic checksum. The
+    ''' fixed-ID frames use it as well.
+    ''' </remarks>
     Public Function CalculateChecksum(ByVal Id As Byte, ByRef FData As Byte()) As Byte
         'Description of Checksum method
         'The data in the frame is to be summed (including the carry bit)
@@ -1581,8 +1587,10 @@ Public Class CNode
 
     ''' <summary>
     ''' This is the same carry-wrapped, inverted sum as CalculateChecksum, except that the
-    ''' Identifier byte is added in too. In this class it is used only for the frames read on 0x61
-    ''' and 0xC1. The frames on 0x3C, 0x7D and the others use CalculateChecksum with Id 0.
+    ''' Identifier byte is added in too. Of the earlier protocol's frames, it is used only for those
+    ''' read on 0x61 and 0xC1; the frames on 0x3C, 0x7D and the others use CalculateChecksum with Id 0.
+    ''' For example, identifier &amp;HC1 with data &amp;H01, &amp;H02 sums to &amp;HC4, and
+    ''' &amp;HC4 Xor &amp;HFF gives &amp;H3B.
     ''' </summary>
     Public Function CalculateEnhancedChecksum(ByVal Id As Byte, ByVal Identifier As Byte, ByRef FData As Byte()) As Byte
         If FData Is Nothing Then Return 0
@@ -1599,7 +1607,8 @@ Public Class CNode
         Return Total Xor 255
     End Function
     ''' <summary>
-    ''' Nothing else in this class sets Connected to True; Set_Default_Values only clears it.
+    ''' Sets the connection state directly. Otherwise it is only set True by a matching
+    ''' Get_Full_Status reply and cleared by Set_Default_Values.
     ''' </summary>
     Public Sub Connect(ByVal con As Boolean)
         _Connected = con

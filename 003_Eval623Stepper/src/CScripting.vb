@@ -2,6 +2,9 @@ Public Class CScripting
 
     Private _MasterTimer As CTimer
     Private _MasterNode As CNode
+    ''' <summary>
+    ''' 101 slots, indices 0-100. A script with more accepted lines than that cannot be stored.
+    ''' </summary>
     Private _ScriptCommand(100) As String
     Private _StateScript As StateScriptEnum = StateScriptEnum.Stopped
     Private _ScriptLength As Integer = 0
@@ -231,6 +234,11 @@ Public Class CScripting
 
     End Sub
 
+    ''' <summary>
+    ''' Splits a stored line into ID, data bytes, comment and delay. For &gt;repeat and &gt;end the
+    ''' ID, byte count and delay keep whatever values the caller passed in. command must be large
+    ''' enough for every data byte on the line; the tick passes 8.
+    ''' </summary>
     Public Sub GetScriptCommand(ByVal index As Integer,
                                 ByRef frameID As Byte,
                                 ByRef command() As Byte,
@@ -508,6 +516,10 @@ Public Class CScripting
 
     End Sub
 
+    ''' <summary>
+    ''' Keeps only the six ID bits, then rebuilds both parity bits from them. Example: 0x3D gets bit
+    ''' 6 set and bit 7 clear, giving 0x7D.
+    ''' </summary>
     Private Sub SetParityAtPID(ByRef PID As Byte)
         PID = PID And CByte(63)
         ' Keeps the 6-bit ID in bits 0-5, sets bit 7 to NOT(ID1 xor ID3 xor ID4 xor ID5) and bit 6
@@ -547,6 +559,10 @@ Public Class CScripting
         End If
     End Sub
 
+    ''' <summary>
+    ''' Index and wait are kept, so RunScriptOnce or RunScriptForever carries on from the same line,
+    ''' in whichever mode is chosen.
+    ''' </summary>
     Public Sub PauseScript()
         MotorDriver623_627_Form.Timer_Script.Enabled = False
         StateScript = StateScriptEnum.Paused
@@ -559,6 +575,10 @@ Public Class CScripting
         End If
     End Sub
 
+    ''' <summary>
+    ''' Unlike pause, this resets position, wait and repeat point, so the next run starts from the
+    ''' top.
+    ''' </summary>
     Public Sub StopScript()
         MotorDriver623_627_Form.Timer_Script.Enabled = False
         StateScript = StateScriptEnum.Stopped

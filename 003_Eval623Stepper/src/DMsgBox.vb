@@ -32,7 +32,7 @@ Public Class DMsgBox
     End Sub
 
     'Play sound.
-    Private Sub DMsgBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub DMsgBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load, Me.Click
         ' A sound plays only if Sound, SetCritical or SetQuestion was set before ShowDialog.
         If _sound IsNot Nothing Then
             My.Computer.Audio.PlaySystemSound(_sound)

@@ -78,6 +78,23 @@ Partial Public Class MotorDriver623_627_Form
 
     End Sub
 
+    ''' <summary>
+    ''' Opens the USB-to-LIN board: the FTDI adapter and the LIN object on it. CTimer calls it again
+    ''' after a LIN error, when MasterTimer exists and takes the new objects.
+    ''' </summary>
+    Public Sub CommBoardInit()
+
+        myFTDI = CreateObject("OnFTDI.clsFTDIMPSSE")
+        myLin = CreateObject("SolleNex.clsLIN")
+        myLin.Initialize(myFTDI)
+
+        If MasterTimer IsNot Nothing Then
+            MasterTimer.FTDI = myFTDI
+            MasterTimer.LIN = myLin
+        End If
+
+    End Sub
+
     Private Sub Enable_Assigned_Buttons()
 
         AID1_But.Enabled = True

@@ -44,3 +44,16 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.Eval623Stepper.My.MySettings
+            Get
+                Return Global.Eval623Stepper.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
