@@ -953,6 +953,8 @@ Partial Public Class MotorDriver623_627_Form
 
     Private Sub SetPos2MButPID5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetPos2MButPID5.Click
 
+        Node.Set_2MotorPositions()
+
     End Sub
 
     Private Sub RunScriptForeverBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunScriptForeverBut.Click
