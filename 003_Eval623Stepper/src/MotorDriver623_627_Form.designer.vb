@@ -1031,7 +1031,6 @@ Partial Class MotorDriver623_627_Form
         '
         'SetPos2MButPID5
         '
-        Me.SetPos2MButPID5.Enabled = False
         Me.SetPos2MButPID5.Location = New System.Drawing.Point(293, 164)
         Me.SetPos2MButPID5.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.SetPos2MButPID5.Name = "SetPos2MButPID5"
