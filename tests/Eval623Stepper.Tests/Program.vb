@@ -65,8 +65,14 @@ Friend Module Program
                 Select (From cell In row.ItemArray Select CStr(cell)).ToArray()).ToList()
     End Function
 
+    ''' <summary>
+    ''' Clears the frame log with its button. Mono's DataGridView keeps a blank row after its table
+    ''' is cleared, which a restart would drop; binding the table again drops it here.
+    ''' </summary>
     Friend Sub ClearLog()
         Click("ClearDat_But")
+        Ctl("LINDGV").DataSource = Nothing
+        Ctl("LINDGV").DataSource = Field(Form, "FrameDataTable")
     End Sub
 
     ''' <summary>A private field of an object of the program, such as the form's Node.</summary>
