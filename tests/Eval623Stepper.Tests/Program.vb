@@ -77,7 +77,11 @@ Friend Module Program
 
     ''' <summary>A private field of an object of the program, such as the form's Node.</summary>
     Friend Function Field(ByVal owner As Object, ByVal name As String) As Object
-        Return owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+        Dim type = owner.GetType()
+        Do Until type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing
+            type = type.BaseType
+        Loop
+        Return type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
     End Function
 
     ''' <summary>Calls a protected or private method, such as the handler of an event.</summary>
