@@ -4,7 +4,7 @@
 Public Class MotionTests
 
     ''' <summary>Sets the motor and stall controls as a user would.</summary>
-    Private Shared Sub SetParameterControls()
+    Friend Shared Sub SetParameterControls()
         Ctl("Irun_NumUpDown").Value = 10
         Ctl("Ihold_NumUpDown").Value = 5
         Ctl("VMax_NumUpDown2").Value = 10
@@ -26,7 +26,7 @@ Public Class MotionTests
     End Sub
 
     ''' <summary>Pos1 = 1234h, Pos2 = 5678h, Vmax 3, Vmin 2.</summary>
-    Private Shared Sub SetPositionControls()
+    Friend Shared Sub SetPositionControls()
         Ctl("SetPos1MSB_NumUpDown").Value = &H12
         Ctl("SetPos1LSB_NumUpDown").Value = &H34
         Ctl("SetPos2MSB_NumUpDown").Value = &H56
