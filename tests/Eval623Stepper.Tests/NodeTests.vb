@@ -61,6 +61,7 @@ Public Class NodeTests
                  n.Connect(False)
                  Dim refused = Assert.ThrowsAny(Of Exception)(New Action(Sub() n.Set_LED_Control()))
                  Assert.Contains("Accesed node is not connected", refused.Message)
+                 Err.Clear()
 
                  ' The full status answer echoes the request, whose first byte the node at address 0 owns.
                  ClearLog()
@@ -91,6 +92,8 @@ Public Class NodeTests
                  Click("HardStopPID1But")
                  Dim mismatch = Assert.ThrowsAny(Of Exception)(New Action(Sub() n.Get_LED_Control()))
                  Assert.Contains("Node address mismatch", mismatch.Message)
+                 ' No VB Catch took the raised errors: Err keeps their description until cleared.
+                 Err.Clear()
              End Sub)
     End Sub
 
