@@ -34,22 +34,25 @@ Public Class NodeTests
                  n.GetStatus()
                  Assert.Equal("FF Addr_2", otp)
                  Assert.Equal("NaN Addr_3", noValue)
-                 Assert.Equal({"1A 81 83 FA", "3D  81 83 FF FF FF FF FF FF ", "3D  81 83 FF FF FF FF FF FF ",
+                 Dim log = Rows()
+                 Assert.Equal({"1A 81 83 ", "3D  81 83 FF FF FF FF FF FF ", "3D  81 83 FF FF FF FF FF FF ",
                                "3C 80 90 83 FB AB FF FF ",
                                "1A 82 83 ", "3D  82 83 FF FF FF FF FF FF ", "1A 82 83 ", "3D  82 83 FF FF FF FF FF FF ",
-                               "29 13 91 54 B3 53",
+                               "29 13 91 54 B3 ",
                                "3C 80 91 83 12 4E 40 82 A5 ", "3C 80 91 83 29 02 16 28 6A ",
                                "3C 80 88 83 32 12 34 56 78 ",
-                               "3C 80 89 83 A5 A2 B2 A5 DD F3",
+                               "3C 80 89 83 A5 A2 B2 A5 DD ",
                                "3C 80 96 83 A5 A2 D2 34 BF ",
                                "22 12 34 A2 32 ",
                                "18 85 83 ",
                                "02 12 34 ",
                                "3C 80 8B 83 12 34 91 12 34 ",
                                "3C 80 80 83 FF FF FF FF FF ", "3D  80 80 83 FF FF FF FF FF ",
-                               "21  80 80 83 FF 1A",
+                               "21  80 80 83 FF ",
                                "01  80 80 "},
-                              Rows().Select(Function(r) r(1) & " " & r(2) & If(r(1) = "1A" AndAlso r(2) = "81 83 " OrElse r(1) = "29" OrElse r(4) = "Set Motor Param" OrElse r(1) = "21", r(3), "")))
+                              log.Select(Function(r) r(1) & " " & r(2)))
+                 ' Classic checksums on the written frames, the enhanced one on the read of 61.
+                 Assert.Equal({"FA", "53", "F3", "1A"}, {log(0)(3), log(8)(3), log(12)(3), log(20)(3)})
              End Sub)
     End Sub
 
