@@ -1089,13 +1089,12 @@ Partial Public Class CNode
         ' The three masked parts use disjoint bits (0xE0, 0x10, 0x0F), so the additions act as a
         ' bitwise Or and never carry. Example: Pos1MSB 0xFF with NAD 3 gives 0xF3.
         Data(0) = (&HE0 And MotorDriver623_627_Form.Pos1MSB) + &H10 + (&HF And NAD1)
-        ' The shift by 3 leaves bit 0 empty, so the 0xF1 mask in effect keeps only bits 4 to 7,
-        ' taken from Pos1MSB bits 1 to 4. Bits 0 to 2 come from Pos1LSB bits 5 to 7, and bit 3
-        ' stays 0. Example: Pos1MSB 0xFF with Pos1LSB 0xFF gives 0xF7.
-        Data(1) = ((&H7 And (MotorDriver623_627_Form.Pos1LSB >> 5)) + (&HF1 And (MotorDriver623_627_Form.Pos1MSB << 3)))
+        ' The 0xF8 mask keeps bits 3 to 7, taken from Pos1MSB bits 0 to 4. Bits 0 to 2 come from
+        ' Pos1LSB bits 5 to 7. Example: Pos1MSB 0xFF with Pos1LSB 0xFF gives 0xFF.
+        Data(1) = ((&H7 And (MotorDriver623_627_Form.Pos1LSB >> 5)) + (&HF8 And (MotorDriver623_627_Form.Pos1MSB << 3)))
         ' This uses the same layout as Data(0) for the second motor, with NAD2 in the low nibble.
         Data(2) = (&HE0 And MotorDriver623_627_Form.Pos2MSB) + &H10 + (&HF And NAD2)
-        Data(3) = ((&H7 And (MotorDriver623_627_Form.Pos2LSB >> 5)) + (&HF1 And (MotorDriver623_627_Form.Pos2MSB << 3)))
+        Data(3) = ((&H7 And (MotorDriver623_627_Form.Pos2LSB >> 5)) + (&HF8 And (MotorDriver623_627_Form.Pos2MSB << 3)))
         Dim Checksum As Byte = CalculateChecksum(0, Data)
         Dim Da As DateTime
         MasterTimer.Write_Frame(Identifier, Data, Checksum, 4, Da)

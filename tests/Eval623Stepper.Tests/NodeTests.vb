@@ -53,6 +53,12 @@ Public Class NodeTests
                               log.Select(Function(r) r(1) & " " & r(2)))
                  ' Classic checksums on the written frames, the enhanced one on the read of 61.
                  Assert.Equal({"FA", "53", "F3", "1A"}, {log(0)(3), log(8)(3), log(12)(3), log(20)(3)})
+                 ' Odd MSBs keep their bit 0, in bit 3 of each motor's second byte.
+                 Ctl("SetPos1MSB_NumUpDown").Value = &H13
+                 Ctl("SetPos2MSB_NumUpDown").Value = &H57
+                 ClearLog()
+                 n.Set_2MotorPositions(3)
+                 Assert.Equal("13 99 54 BB ", Rows().Single()(2))
              End Sub)
     End Sub
 
