@@ -156,14 +156,17 @@ Public Class CScripting
                 MotorDriver623_627_Form.FileNameTB.Text = openFileDialog1.SafeFileName
             Catch Ex As Exception
                 MsgBox("Unspecified error in file")
+                Exit Sub
             End Try
-
+        Else
+            ' A cancelled dialog keeps the loaded script.
+            Exit Sub
         End If
 
-        ' This runs even when the dialog is cancelled or reading failed. Content is then "No
-        ' file", the old script is still cleared and the Run buttons are disabled.
         MsgBox(content)
         ScriptLength = 0
+        ' A new script runs from its first line, even after a pause further down the old one.
+        ScriptIndex = 0
         Array.Clear(ScriptCommand, 0, ScriptCommand.Length)
         'parsing script
         contentarray = content.Split(vbCrLf)
@@ -217,8 +220,7 @@ Public Class CScripting
         Dim array_command() As String = ScriptCommand
         array_command(index) = command
         ScriptCommand = array_command
-        ' ScriptLength is the highest index used, not a count. A one-line script leaves it 0, and
-        ' RunScriptOnce and RunScriptForever then report no loaded script.
+        ' ScriptLength is the highest index used, not a count: a one-line script leaves it 0.
         If index > ScriptLength Then
             ScriptLength = index
         End If
@@ -236,8 +238,8 @@ Public Class CScripting
 
     ''' <summary>
     ''' Splits a stored line into ID, data bytes, comment and delay. For &gt;repeat and &gt;end the
-    ''' ID, byte count and delay keep whatever values the caller passed in. command must be large
-    ''' enough for every data byte on the line; the tick passes 8.
+    ''' ID, byte count and delay keep whatever values the caller passed in. bytes counts every data
+    ''' byte on the line, but only as many as command holds are stored; the tick passes 8.
     ''' </summary>
     Public Sub GetScriptCommand(ByVal index As Integer,
                                 ByRef frameID As Byte,
@@ -289,14 +291,15 @@ Public Class CScripting
 
             ' With spaces removed, data starts at position 12, after ">", 7 delay digits, ":" and
             ' 2 ID digits (11 characters). Each 2 hex digits fill one byte, so 27 characters give
-            ' 8 bytes. At most 8 bytes fit the caller's buffer.
+            ' 8 bytes. Bytes past the caller's buffer are counted, not stored, so the line fails
+            ' the length check.
             sub_command = Replace(sub_command, " ", "")
             CMDlength = Len(sub_command)
             bytes = 0
 
             For i As Integer = 0 To ((CMDlength - 11) / 2) - 1
                 hexchar = Mid(sub_command, 12 + i * 2, 2)
-                command(i) = Convert.ToByte(hexchar, 16)
+                If i < command.Length Then command(i) = Convert.ToByte(hexchar, 16)
                 bytes = bytes + 1
             Next
 
@@ -368,11 +371,15 @@ Public Class CScripting
         If ScriptWait = 0 Then
 
             ' This may change ScriptPID through a frame 60 assignment before the validity check
-            ' below reads it.
+            ' below reads it. The timer is held off meanwhile, since a PID assignment error shows a
+            ' modal box that ticks would otherwise re-enter behind.
+            MotorDriver623_627_Form.Timer_Script.Enabled = False
             GetScriptCommand(ScriptIndex, frameID, FRAME, bytes, comment, delay)
+            MotorDriver623_627_Form.Timer_Script.Enabled = True
 
             'Checking PID of obtaned command
-            If IsFrameValid(frameID, ScriptPID, bytes) Or IsFrameValid(frameID, ScriptPID, CByte(ScriptIndex)) Then
+            ' Only >repeat and >end, with ID 0, are checked by their index instead of their length.
+            If IsFrameValid(frameID, ScriptPID, bytes) Or (frameID = 0 AndAlso IsFrameValid(frameID, ScriptPID, CByte(ScriptIndex))) Then
                 If ScriptCommand(ScriptIndex).Equals(">repeat") Or ScriptCommand(ScriptIndex).Equals(">end") Then
                     If ScriptCommand(ScriptIndex).Equals(">repeat") Then
                         RepeatIndex = ScriptIndex
@@ -532,7 +539,7 @@ Public Class CScripting
     End Sub
 
     Public Sub RunScriptOnce()
-        If ScriptLength > 0 Then
+        If ScriptCommand(0) IsNot Nothing Then
             MotorDriver623_627_Form.Timer_Script.Enabled = True
             StateScript = StateScriptEnum.RunOnce
             'style buttons
@@ -546,7 +553,7 @@ Public Class CScripting
     End Sub
 
     Public Sub RunScriptForever()
-        If ScriptLength > 0 Then
+        If ScriptCommand(0) IsNot Nothing Then
             MotorDriver623_627_Form.Timer_Script.Enabled = True
             StateScript = StateScriptEnum.RunForever
             'style buttons
@@ -566,7 +573,7 @@ Public Class CScripting
     Public Sub PauseScript()
         MotorDriver623_627_Form.Timer_Script.Enabled = False
         StateScript = StateScriptEnum.Paused
-        If ScriptLength > 0 Then
+        If ScriptCommand(0) IsNot Nothing Then
             'style buttons
             MotorDriver623_627_Form.RunScriptOnceBut.Enabled = True
             MotorDriver623_627_Form.RunScriptForeverBut.Enabled = True
@@ -644,6 +651,9 @@ Public Class CScripting
         Dim PIDindex As Integer = 0
 
         PIDindex = Array.IndexOf(PIDs, PID)
+        ' >repeat and >end carry ID 0, which stands for slot 10: a slot 0-9 not yet assigned holds 0
+        ' as well.
+        If PID = 0 Then PIDindex = 10
 
         ' The slot test comes first, so an ID placed in a slot follows that slot's rule even if it
         ' is 60 or 125. Slots 6-9 and ID 125 carry no script data.

@@ -74,7 +74,8 @@ Public Class ScriptTests
                                             ">0000000:ZZ 11 05" & vbCrLf &
                                             ">0000000:0B 11 05 'hard stop" & vbCrLf &
                                             ">0000000:0B 11" & vbCrLf &
-                                            ">0000000:10 'position" & vbCrLf))
+                                            ">0000000:10 'position" & vbCrLf &
+                                            ">0000000:3C 80 90 83 FB AB FF FF FF FF" & vbCrLf))
                  Assert.Equal("Wrong syntax of script:" & vbCrLf & ">0000000:ZZ 11 05", shown(2).Substring(shown(2).IndexOf(":") + 2))
                  ClearLog()
                  Dim reported = Answering(DialogResult.OK, Nothing, Sub()
@@ -82,7 +83,9 @@ Public Class ScriptTests
                                                                           Assert.True(Ctl("StopScriptBut").Enabled)
                                                                           WaitFor(Function() Not IsRunning())
                                                                       End Sub)
-                 Assert.Equal({"Command is not valid" & vbCrLf & ">0000000:0B 11"}, reported.Select(Function(s) s.Substring(s.IndexOf(":") + 2)))
+                 Assert.Equal({"Command is not valid" & vbCrLf & ">0000000:0B 11",
+                               "Command is not valid" & vbCrLf & ">0000000:3C 80 90 83 FB AB FF FF FF FF"},
+                              reported.Select(Function(s) s.Substring(s.IndexOf(":") + 2)))
                  Dim log = Rows()
                  Assert.Equal(5, log.Count)
                  Assert.Equal({"3C", "11 06 B7 00 CA 8B 4C 0D ", "81", "assign 0-3"}, log(0).Skip(1).ToArray())
@@ -115,6 +118,33 @@ Public Class ScriptTests
                  Assert.False(IsRunning())
                  Assert.Equal("0B", Rows()(log.Count)(1))
                  Assert.Equal(0, Field(Scripting, "_ScriptIndex"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ALoopRunsBeforeEverySlotIsAssignedAndANewScriptStartsAtItsTop()
+        OnUi(Sub()
+                 NodeReadTests.Unlocked()
+                 Scripting.ScriptPID = New Byte(10) {}
+                 Load(TempFile(">0000000:3C 11 06 B7 00 CA 8B 4C 0D'assign 0-3" & vbCrLf & ">repeat" & vbCrLf & ">0000000:0B 11 05'stop" & vbCrLf & ">end" & vbCrLf))
+                 ClearLog()
+                 Dim reported = Answering(DialogResult.OK, Nothing, Sub()
+                                                                          Click("RunScriptForeverBut")
+                                                                          WaitFor(Function() Rows().Count >= 4)
+                                                                          Click("PauseScriptBut")
+                                                                      End Sub)
+                 Assert.Empty(reported)
+                 Assert.Equal({"3C", "0B", "0B", "0B"}, Rows().Take(4).Select(Function(r) r(1)))
+
+                 ' Paused within the loop, a shorter script is loaded and run from its first line.
+                 Load(TempFile(">0000000:0B 11 05'one" & vbCrLf & ">0000000:0B 11 06'two" & vbCrLf))
+                 ClearLog()
+                 reported = Answering(DialogResult.OK, Nothing, Sub()
+                                                                     Click("RunScriptOnceBut")
+                                                                     WaitFor(Function() Not IsRunning())
+                                                                 End Sub)
+                 Assert.Empty(reported)
+                 Assert.Equal({"one", "two"}, Rows().Select(Function(r) r(4)))
              End Sub)
     End Sub
 
