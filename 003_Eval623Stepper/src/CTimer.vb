@@ -136,6 +136,8 @@ Public Class CTimer
         _Buffer.Checksum = 0
         _Buffer.WriteFrame = False
         _Buffer.DataLength = NumOfBytes
+        ' Cleared here, so a read that throws on the bus does not return the last read's data.
+        _RecieveData = False
         _Busy = True
         LinReady = False
 
