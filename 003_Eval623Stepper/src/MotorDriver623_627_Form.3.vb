@@ -270,7 +270,7 @@ Partial Public Class MotorDriver623_627_Form
         'dcm to modify to not print the check sum align with target doc
         Dim txt As String = "{0:T}.{1}"
         Dim thismsg As String() 'stores the the values to be written at a time
-        Dim TimeStr As String = String.Format(txt, Time, Time.Millisecond.ToString()) 'combines the time with its ms string
+        Dim TimeStr As String = String.Format(txt, Time, Time.Millisecond.ToString("D3")) 'combines the time with its ms string
         Dim i As Integer
         If Data Is Nothing Then
 
