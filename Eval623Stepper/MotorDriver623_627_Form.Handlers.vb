@@ -14,7 +14,7 @@ Imports System.Timers.Timer
 Partial Public Class MotorDriver623_627_Form
     Inherits System.Windows.Forms.Form
 
-    Private Sub ButOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Get_FullStatus.Click
+    Private Sub Get_FullStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Get_FullStatus.Click
 
         ' The group boxes are enabled after this call whatever the reply was. This click is what
         ' unlocks the rest of the form.
@@ -360,7 +360,7 @@ Partial Public Class MotorDriver623_627_Form
 
     End Sub
 
-    Private Sub DGV1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles LINDGV.CellFormatting
+    Private Sub LINDGV_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles LINDGV.CellFormatting
 
         ' The colour depends only on whether the table has any rows, and it applies to every cell.
         If FrameDataTable.Rows.Count <> 0 Then
@@ -516,7 +516,7 @@ Partial Public Class MotorDriver623_627_Form
     ''' runs when the up-down sets the track bar. The round trip stops because assigning an equal
     ''' Value raises no further event.
     ''' </summary>
-    Private Sub VminTB2_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VminTB2.ValueChanged
+    Private Sub VminTB2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VminTB2.ValueChanged
 
         VMin_NumUpDown2.Value = VminTB2.Value
         myVMin2 = VminTB2.Value
