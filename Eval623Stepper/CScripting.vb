@@ -17,7 +17,7 @@ Public Class CScripting
     ''' Data length per slot: slot 0 takes 7 bytes, slot 1 takes 2, and so on. Entries 6-9 are
     ''' lengths of frames read back.
     ''' </summary>
-    Private _LengthPID As Object = New Byte() {7, 2, 1, 3, 2, 6, 4, 8, 8, 1}
+    Private _LengthPID As Byte() = {7, 2, 1, 3, 2, 6, 4, 8, 8, 1}
     Private _ScriptIndex As Integer = 0
     Private _RepeatIndex As Integer = 0
     Private _RepeatBool As Boolean = False
@@ -217,9 +217,7 @@ Public Class CScripting
     End Sub
 
     Public Sub SetScriptStringCommand(ByVal index As Integer, ByVal command As String)
-        Dim array_command() As String = ScriptCommand
-        array_command(index) = command
-        ScriptCommand = array_command
+        ScriptCommand(index) = command
         ' ScriptLength is the highest index used, not a count: a one-line script leaves it 0.
         If index > ScriptLength Then
             ScriptLength = index
@@ -227,9 +225,8 @@ Public Class CScripting
     End Sub
 
     Public Sub GetScriptStringCommand(ByVal index As Integer, ByRef command As String)
-        Dim array_command() As String = ScriptCommand
         If index <= ScriptLength Then
-            command = array_command(index)
+            command = ScriptCommand(index)
         Else
             command = ""
         End If

@@ -93,7 +93,6 @@ Public Class CTimer
         _Buffer.PID = PID
         ' DataLength is taken from NumOfBytes and Data refers to the caller's array, so Data must
         ' hold at least NumOfBytes bytes.
-        ReDim _Buffer.Data(NumOfBytes - 1)
         _Buffer.Data = Data
         _Buffer.Checksum = Chsm
         _Buffer.WriteFrame = True
@@ -205,7 +204,7 @@ Public Class CTimer
                 Missing_supply = False
             End If
 
-        Catch ex As Exception When Err.Description = "Transmission corrupted, Tx <> Rx" And Missing_supply = 0
+        Catch ex As Exception When Err.Description = "Transmission corrupted, Tx <> Rx" And Missing_supply = False
             'Reseting message ID collision avoidance.
             With mFTDI.MPSSEPortIO
                 ' Pulses GPIOL3 low for 40 ms before the retry.

@@ -323,9 +323,9 @@ Partial Public Class MotorDriver623_627_Form
     Private Sub Vmax_TB1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Vmax_TB1.Scroll
 
         VMax_NumUpDown.Value = Vmax_TB1.Value
-        ' CType to Byte throws OverflowException above 255, so the track bar maximum must stay at
-        ' or below 255.
-        myVMax = CType(Vmax_TB1.Value, Byte)
+        ' The conversion to Byte throws OverflowException above 255, so the track bar maximum must
+        ' stay at or below 255.
+        myVMax = Vmax_TB1.Value
 
     End Sub
 
@@ -348,7 +348,7 @@ Partial Public Class MotorDriver623_627_Form
     Private Sub Vmin_TB1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Vmin_TB1.Scroll
 
         VMin_NumUpDown.Value = Vmin_TB1.Value
-        myVMin = CType(Vmin_TB1.Value, Byte)
+        myVMin = Vmin_TB1.Value
 
 
     End Sub
@@ -385,7 +385,7 @@ Partial Public Class MotorDriver623_627_Form
         For i As Integer = 0 To 4
 
             col(i) = New Data.DataColumn(i.ToString())
-            col(i).DataType = Type.GetType("System.String")
+            col(i).DataType = GetType(String)
             Select Case i
                 Case 0
                     col(i).ColumnName = "Time"
@@ -1064,11 +1064,9 @@ Partial Public Class MotorDriver623_627_Form
             System.Windows.Forms.MessageBox.Show("No input had been entered.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         ElseIf TextBoxOTP_data.Text.Length < 2 Then
-            Dim temp1 As String
             ' The padded text is written back to the box, so the user sees the value that will be
             ' sent.
-            temp1 = "0" + TextBoxOTP_data.Text
-            TextBoxOTP_data.Text = temp1
+            TextBoxOTP_data.Text = "0" + TextBoxOTP_data.Text
 
         End If
 
