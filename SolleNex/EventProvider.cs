@@ -17,7 +17,7 @@ internal sealed partial class __clsLINScriptInterpreter_EventProvider : __clsLIN
         // Identifies the event interface requested from the container.
         System.Guid guid = new System.Guid(new byte[] { 141, 13, 7, 81, 174, 251, 131, 67, 171, 161, 17, 184, 77, 228, 90, 233 });
         m_ConnectionPointContainer.FindConnectionPoint(ref guid, out pCP);
-        m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+        m_ConnectionPoint = pCP;
         m_aEventSinkHelpers = new System.Collections.ArrayList();
     }
 
@@ -66,17 +66,17 @@ internal sealed partial class __clsLINScriptInterpreter_EventProvider : __clsLIN
                     // remain.
                     cnt = m_aEventSinkHelpers.Count;
                     i = 0;
-                    while ((i < cnt))
+                    while (i < cnt)
                     {
-                        sinkHelper = ((__clsLINScriptInterpreter_SinkHelper)(m_aEventSinkHelpers[i]));
+                        sinkHelper = (__clsLINScriptInterpreter_SinkHelper)m_aEventSinkHelpers[i];
                         // Only the first matching helper is removed, so a delegate added twice
                         // must be removed twice; an unknown delegate changes nothing.
-                        if (((sinkHelper.m_ExecutionProgressDelegate != null) 
-                                    && sinkHelper.m_ExecutionProgressDelegate.Equals(value)))
+                        if (sinkHelper.m_ExecutionProgressDelegate != null
+                            && sinkHelper.m_ExecutionProgressDelegate.Equals(value))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((cnt > 1))
+                            if (cnt > 1)
                             {
                                 break;
                             }
@@ -87,7 +87,7 @@ internal sealed partial class __clsLINScriptInterpreter_EventProvider : __clsLIN
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        i = (i + 1);
+                        i = i + 1;
                     }
                 }
             }
@@ -101,10 +101,9 @@ internal sealed partial class __clsLINScriptInterpreter_EventProvider : __clsLIN
         }
     }
 
-    public __clsLINScriptInterpreter_EventProvider(object ContainerObject) : 
-            base()
+    public __clsLINScriptInterpreter_EventProvider(object ContainerObject)
     {
-        m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(ContainerObject));
+        m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)ContainerObject;
     }
 
     public void Dispose()
