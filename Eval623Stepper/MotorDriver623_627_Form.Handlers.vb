@@ -32,7 +32,7 @@ Partial Public Class MotorDriver623_627_Form
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MotorDriver623_627_Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The comm board is initialised before any control is set up.
         CommBoardInit()
@@ -103,7 +103,7 @@ Partial Public Class MotorDriver623_627_Form
 
     End Sub
 
-    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub MotorDriver623_627_Form_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
 
         ' The order matters because CNode takes the timer and CScripting takes both the node and
@@ -114,7 +114,7 @@ Partial Public Class MotorDriver623_627_Form
         Scripting = New CScripting(Node, MasterTimer)
 
         ' write_message adds rows to FrameDataTable, which exists only after this call. This also
-        ' replaces the data source assigned in Form1_Load.
+        ' replaces the data source assigned in MotorDriver623_627_Form_Load.
         CreateFrameDataTable()
 
     End Sub
