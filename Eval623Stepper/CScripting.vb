@@ -114,11 +114,11 @@ Public Class CScripting
     End Property
 
 
-    Private Property RepeatBool() As Integer
+    Private Property RepeatBool() As Boolean
         Get
             RepeatBool = _RepeatBool
         End Get
-        Set(ByVal value As Integer)
+        Set(ByVal value As Boolean)
             _RepeatBool = value
         End Set
     End Property
