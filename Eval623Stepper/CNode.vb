@@ -117,7 +117,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -133,10 +133,10 @@ Partial Public Class CNode
         Data(7) = &HFF And Eval623Stepper.MotorDriver623_627_Form.Pos2LSB
         ' The frame ID is 60, the diagnostic frame, so the classic checksum is used rather than
         ' the enhanced one.
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Set_Posotion (2 motors)", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Set_Posotion (2 motors)", 1)
     End Sub
 
     ''' <summary>
@@ -157,7 +157,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         ' 60 is &H3C, the LIN master request frame. Byte 1 (&H6) is a single-frame PCI with six
         ' data bytes, and &HB7 is the assign-frame-identifier-range service. Byte 3 is the start
@@ -172,17 +172,17 @@ Partial Public Class CNode
         Data(5) = PID2
         Data(6) = PID3
         Data(7) = PID4
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "AssignID1", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "AssignID1", 1)
         Data = Nothing
         ' &H7D is the protected identifier of the LIN slave response frame &H3D. The response is
         ' logged before the Nothing check, so a missing reply still appears in the log, with
         ' checksum 0.
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "AssignID1 resp", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "AssignID1 resp", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -195,7 +195,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -207,14 +207,14 @@ Partial Public Class CNode
         Data(5) = PID2
         Data(6) = PID3
         Data(7) = PID4
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "AssignID2", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "AssignID2", 1)
         Data = Nothing
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "AssignID2 resp", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "AssignID2 resp", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -457,7 +457,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -470,15 +470,15 @@ Partial Public Class CNode
         Data(5) = &H0
         Data(6) = &H28
         Data(7) = &H10
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
         ' wait for 80 ms as described in LIN spec if not response then reset node states
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "ReadByID", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "ReadByID", 1)
         Data = Nothing
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "ReadByID resp1", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "ReadByID resp1", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -494,7 +494,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Data() As Byte
         Dim Timestamp As DateTime
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         ' set this controler only if node is connected
         If _Connected Then
@@ -507,10 +507,10 @@ Partial Public Class CNode
             ' False gives 0. Bit 0 is always set. For example, with only CalEn and ControlEn True
             ' the byte is &H80 Or &H10 Or &H1 = &H91.
             Data(3) = (CInt(_CalEn) * -&H80) Or (CInt(_PWMFrequency) * -&H40) Or (CInt(_LEDsEn) * -&H20) Or (CInt(_ControlEn) * -&H10) Or (CInt(_LED3On) * -&H8) Or (CInt(_LED2On) * -&H4) Or (CInt(_LED1On) * -&H2) Or &H1
-            EnhancedChecksum = CalculateChecksum(0, Data)
+            Checksum = CalculateChecksum(0, Data)
             Timestamp = Nothing
-            MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 4, Timestamp)
-            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Set_LED_Control command", 1)
+            MasterTimer.Write_Frame(PID, Data, Checksum, 4, Timestamp)
+            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Set_LED_Control command", 1)
         Else
             Err.Raise(601, , "Accesed node is not connected, please scan network")
         End If
@@ -526,7 +526,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Data() As Byte
         Dim Timestamp As DateTime
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         ' set this controler only if node is connected
         If _Connected Then
@@ -536,10 +536,10 @@ Partial Public Class CNode
             Data(1) = _Cal11
             Data(2) = _Cal22
             Data(3) = _Cal33
-            EnhancedChecksum = CalculateChecksum(0, Data)
+            Checksum = CalculateChecksum(0, Data)
             Timestamp = Nothing
-            MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 4, Timestamp)
-            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Set_Cal_Param1 command", 1)
+            MasterTimer.Write_Frame(PID, Data, Checksum, 4, Timestamp)
+            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Set_Cal_Param1 command", 1)
 
             ' The same Timestamp variable is passed again and is not cleared between the two
             ' frames.
@@ -553,9 +553,9 @@ Partial Public Class CNode
             Data(5) = _Cal31
             Data(6) = _Cal32
             Data(7) = &HFF
-            EnhancedChecksum = CalculateChecksum(0, Data)
-            MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Set_Cal_Param2 command", 1)
+            Checksum = CalculateChecksum(0, Data)
+            MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Set_Cal_Param2 command", 1)
         Else
             Err.Raise(601, , "Accesed node is not connected, please scan network")
         End If
@@ -566,7 +566,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim byData() As Byte
         Dim Timestamp As DateTime
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         ' set this controler only if node is connected
         If _Connected Then
@@ -578,10 +578,10 @@ Partial Public Class CNode
             ' example, address 5 gives &HF5.
             byData(2) = (&HF0 Or address)
             byData(3) = data
-            EnhancedChecksum = CalculateChecksum(0, byData)
+            Checksum = CalculateChecksum(0, byData)
             Timestamp = Nothing
-            MasterTimer.Write_Frame(PID, byData, EnhancedChecksum, 4, Timestamp)
-            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, byData, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Set_OTP_Param command, OTP address: " & address.ToString("X2"), 1)
+            MasterTimer.Write_Frame(PID, byData, Checksum, 4, Timestamp)
+            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, byData, Checksum, False, "Node " & _NodeAddress.ToString, "Set_OTP_Param command, OTP address: " & address.ToString("X2"), 1)
         Else
             Err.Raise(601, , "Accesed node is not connected, please scan network")
         End If
@@ -591,17 +591,17 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim byData() As Byte
         Dim Timestamp As DateTime
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         If _Connected Then
             PID = &H20
             ReDim byData(1)
             byData(0) = (&HC0 Or _NodeAddress)
             byData(1) = &HFF
-            EnhancedChecksum = CalculateChecksum(0, byData)
+            Checksum = CalculateChecksum(0, byData)
             Timestamp = Nothing
-            MasterTimer.Write_Frame(PID, byData, EnhancedChecksum, 2, Timestamp)
-            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, byData, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Set_Signal_response_Address", 1)
+            MasterTimer.Write_Frame(PID, byData, Checksum, 2, Timestamp)
+            Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, byData, Checksum, False, "Node " & _NodeAddress.ToString, "Set_Signal_response_Address", 1)
         Else
             Err.Raise(601, , "Accesed node is not connected, please scan network")
         End If
@@ -612,7 +612,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -626,14 +626,14 @@ Partial Public Class CNode
         Data(5) = &HFF
         Data(6) = &HFF
         Data(7) = &HFF
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Get_Full_Status request command", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Get_Full_Status request command", 1)
         Data = Nothing
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_Full_Status response command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_Full_Status response command", 1)
         ' No response clears every status field and _Connected without raising. The caller only
         ' sees Connected turn False.
         If Data Is Nothing Then
@@ -680,7 +680,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -692,13 +692,13 @@ Partial Public Class CNode
         Data(5) = &HFF
         Data(6) = &HFF
         Data(7) = &HFF
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Get_Actual_Param1 request command", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Get_Actual_Param1 request command", 1)
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_Actual_Param1 response command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_Actual_Param1 response command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -729,7 +729,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -741,13 +741,13 @@ Partial Public Class CNode
         Data(5) = &HFF
         Data(6) = &HFF
         Data(7) = &HFF
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Get_Actual_Param2 request command", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Get_Actual_Param2 request command", 1)
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_Actual_Param2 response command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_Actual_Param2 response command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -779,7 +779,7 @@ Partial Public Class CNode
         Dim PID As Byte
         Dim Timestamp As DateTime
         Dim Data() As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         PID = 60
         ReDim Data(7)
@@ -791,13 +791,13 @@ Partial Public Class CNode
         Data(5) = &HFF
         Data(6) = &HFF
         Data(7) = &HFF
-        EnhancedChecksum = CalculateChecksum(0, Data)
+        Checksum = CalculateChecksum(0, Data)
         Timestamp = Nothing
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Get_OTP_Param1 request command", 1)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Get_OTP_Param1 request command", 1)
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_OTP_Param1 response command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_OTP_Param1 response command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -836,12 +836,12 @@ Partial Public Class CNode
         Data(5) = &HFF
         Data(6) = &HFF
         Data(7) = &HFF
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        MasterTimer.Write_Frame(PID, Data, EnhancedChecksum, 8, Timestamp)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, EnhancedChecksum, False, "Node " & _NodeAddress.ToString, "Get_OTP_Param2 request command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        MasterTimer.Write_Frame(PID, Data, Checksum, 8, Timestamp)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, PID, Data, Checksum, False, "Node " & _NodeAddress.ToString, "Get_OTP_Param2 request command", 1)
         Data = MasterTimer.Read_Frame(&H7D, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_OTP_Param2 response command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H7D, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_OTP_Param2 response command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -873,14 +873,14 @@ Partial Public Class CNode
         ' this function reads actual data from slave node
         Dim Timestamp As DateTime
         Dim Data(1) As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         Timestamp = Nothing
         ' This is a two-byte read: byte 0 is checked against the node address and byte 1 carries
         ' the flags.
         Data = MasterTimer.Read_Frame(&H11, 2, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H11, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_Status command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H11, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_Status command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -907,12 +907,12 @@ Partial Public Class CNode
         ' this function reads data from slave node
         Dim Timestamp As DateTime
         Dim Data(1) As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         Timestamp = Nothing
         Data = MasterTimer.Read_Frame(&H50, 2, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H50, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_LED_Control command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H50, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_LED_Control command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
@@ -938,12 +938,12 @@ Partial Public Class CNode
         ' this function reads data from slave node
         Dim Timestamp As DateTime
         Dim Data(7) As Byte
-        Dim EnhancedChecksum As Byte
+        Dim Checksum As Byte
 
         Timestamp = Nothing
         Data = MasterTimer.Read_Frame(&H92, 8, Timestamp)
-        EnhancedChecksum = CalculateChecksum(0, Data)
-        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H92, Data, EnhancedChecksum, True, "Node " & _NodeAddress.ToString, "Get_Color command", 1)
+        Checksum = CalculateChecksum(0, Data)
+        Eval623Stepper.MotorDriver623_627_Form.write_message(Timestamp, &H92, Data, Checksum, True, "Node " & _NodeAddress.ToString, "Get_Color command", 1)
         If Data Is Nothing Then
             ' node is not connected
             Set_Default_Values()
